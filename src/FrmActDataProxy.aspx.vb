@@ -115,7 +115,7 @@ Public Class FrmActDataProxy
 
             Dim strUrl As String
             dt = MsDbFun.GetDbTable(strSQL)
-            If dt.Rows.Count > 0 Then
+            If strPhrase <> "" AndAlso dt.Rows.Count > 0 Then
                 ' The menu URL is taken relative to the parent folder, e.g.
                 ' "../Page.aspx?menuid=12&acmYear=...".
                 strUrl = "../" & dt.Rows(0)("mnuUrl") & "?menuid=" & dt.Rows(0)("PK_MnuNo") & Me.GeAllParamsTxt

@@ -39,21 +39,21 @@ Partial Class FrmSearchPayName
             ' query text. HtmlEncode of empty text stays empty, so the two stay in step; a
             ' placeholder without a parameter makes the query fail.
             If Server.HtmlEncode(Me.TBacnBank.Text) <> "" Then
-                .Add(New SqlParameter("@parAcnBankName", Server.HtmlEncode(Me.TBacnBank.Text)))
+                .Add(New SqlParameter("@parAcnBankName", Me.TBacnBank.Text))
             End If
             If Server.HtmlEncode(Me.TBacnBankNo.Text) <> "" Then
-                .Add(New SqlParameter("@parAcnBankNo", Server.HtmlEncode(Me.TBacnBankNo.Text)))
+                .Add(New SqlParameter("@parAcnBankNo", Me.TBacnBankNo.Text))
             End If
             If Server.HtmlEncode(Me.TBacnDepositor.Text) <> "" Then
-                .Add(New SqlParameter("@parAcnDepositor", Server.HtmlEncode(Me.TBacnDepositor.Text)))
+                .Add(New SqlParameter("@parAcnDepositor", Me.TBacnDepositor.Text))
             End If
             If Server.HtmlEncode(Me.TBacnDepositorNo.Text) <> "" Then
-                .Add(New SqlParameter("@parAcnDepositorNo", Server.HtmlEncode(Me.TBacnDepositorNo.Text)))
+                .Add(New SqlParameter("@parAcnDepositorNo", Me.TBacnDepositorNo.Text))
             End If
             If Server.HtmlEncode(Me.TBacnPayName.Text) <> "" Then
                 ' Only the payee name gets a trailing "%", so "Li" matches names starting with
                 ' "Li". The other filters have no wildcard added.
-                .Add(New SqlParameter("@parAcnPayName", Server.HtmlEncode(Me.TBacnPayName.Text) & "%"))
+                .Add(New SqlParameter("@parAcnPayName", Me.TBacnPayName.Text & "%"))
             End If
         End With
         Dim dt As DataTable = MsDbFun.GetDbTable(cmd, Nothing, Nothing, -1)
@@ -62,6 +62,7 @@ Partial Class FrmSearchPayName
     End Sub
 
     Protected Sub BtnShow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnShow.Click
+        Me.DataGrid1.CurrentPageIndex = 0
         Call LoadData()
     End Sub
 

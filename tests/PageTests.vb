@@ -59,6 +59,7 @@ Public Class PageTests
         Assert.Equal("", Page("FrmActDataProxy.aspx"))
         Assert.Contains("無法找到該筆資料，已被過濾掉。", Page("FrmActDataProxy.aspx?acmWordNum=W9"))
         Assert.Contains("找不到單元可顯示該筆資料。", Page("FrmActDataProxy.aspx?acmWordNum=T2&acppayno1=3"))
+        Assert.Contains("找不到單元可顯示該筆資料。", Page("FrmActDataProxy.aspx?acmWordNum=S4"))
     End Sub
 
     <Fact>
@@ -74,6 +75,7 @@ Public Class PageTests
     <Fact>
     Public Sub SearchPayNameListsThePayeesOfANamePrefix()
         Assert.Equal({"Lin A", "Lin B"}, Payees(PostBack(Page("FrmSearchPayName.aspx"), "TBacnPayName", "Li", "BtnShow", "查詢")))
+        Assert.Single(Payees(PostBack(Page("FrmSearchPayName.aspx"), "TBacnPayName", "O'N", "TBacnBank", "D&E", "BtnShow", "查詢")))
     End Sub
 
     <Fact>
@@ -85,5 +87,6 @@ Public Class PageTests
         Dim second = PostBack(first, "TBacnPayName", "P", "__EVENTTARGET", nextPage, "__EVENTARGUMENT", "")
         Assert.Equal(10, Payees(first).Count)
         Assert.Equal(2, Payees(second).Except(Payees(first)).Count())
+        Assert.Equal({"Lee"}, Payees(PostBack(second, "TBacnPayName", "", "TBacnBankNo", "700", "BtnShow", "查詢")))
     End Sub
 End Class
