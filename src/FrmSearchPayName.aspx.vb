@@ -36,21 +36,20 @@ Partial Class FrmSearchPayName
             }
         With cmd.Parameters
             ' Each parameter is added under the same non-empty test as its placeholder in the
-            ' query text. HtmlEncode of empty text stays empty, so the two stay in step; a
-            ' placeholder without a parameter makes the query fail.
-            If Server.HtmlEncode(Me.TBacnBank.Text) <> "" Then
+            ' query text; a placeholder without a parameter makes the query fail.
+            If Me.TBacnBank.Text <> "" Then
                 .Add(New SqlParameter("@parAcnBankName", Me.TBacnBank.Text))
             End If
-            If Server.HtmlEncode(Me.TBacnBankNo.Text) <> "" Then
+            If Me.TBacnBankNo.Text <> "" Then
                 .Add(New SqlParameter("@parAcnBankNo", Me.TBacnBankNo.Text))
             End If
-            If Server.HtmlEncode(Me.TBacnDepositor.Text) <> "" Then
+            If Me.TBacnDepositor.Text <> "" Then
                 .Add(New SqlParameter("@parAcnDepositor", Me.TBacnDepositor.Text))
             End If
-            If Server.HtmlEncode(Me.TBacnDepositorNo.Text) <> "" Then
+            If Me.TBacnDepositorNo.Text <> "" Then
                 .Add(New SqlParameter("@parAcnDepositorNo", Me.TBacnDepositorNo.Text))
             End If
-            If Server.HtmlEncode(Me.TBacnPayName.Text) <> "" Then
+            If Me.TBacnPayName.Text <> "" Then
                 ' Only the payee name gets a trailing "%", so "Li" matches names starting with
                 ' "Li". The other filters have no wildcard added.
                 .Add(New SqlParameter("@parAcnPayName", Me.TBacnPayName.Text & "%"))
