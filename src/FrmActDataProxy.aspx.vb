@@ -37,7 +37,7 @@ Public Class FrmActDataProxy
         GetActDataStatus()
     End Sub
 
-    Private Function GeAllParamsTxt() As String
+    Private Function GetAllParamsTxt() As String
         ' Starts with "&" because the target URL already carries "?menuid=", e.g.
         ' "&acmYear=0&acmWordNum=A1&acmNo=0&acmNo1=2...".
         Dim strParams As String = "&acmYear=" & intDefYear & "&acmWordNum=" & strDefAcmWordNum _
@@ -118,7 +118,7 @@ Public Class FrmActDataProxy
             If strPhrase <> "" AndAlso dt.Rows.Count > 0 Then
                 ' The menu URL is taken relative to the parent folder, e.g.
                 ' "../Page.aspx?menuid=12&acmYear=...".
-                strUrl = "../" & dt.Rows(0)("mnuUrl") & "?menuid=" & dt.Rows(0)("PK_MnuNo") & Me.GeAllParamsTxt
+                strUrl = "../" & dt.Rows(0)("mnuUrl") & "?menuid=" & dt.Rows(0)("PK_MnuNo") & Me.GetAllParamsTxt
             End If
             If strUrl <> "" Then
                 Response.Redirect(strUrl)
