@@ -40,10 +40,9 @@ Public Class FrmActDataProxy
     Private Function GetAllParamsTxt() As String
         ' Starts with "&" because the target URL already carries "?menuid=", e.g.
         ' "&acmYear=0&acmWordNum=A1&acmNo=0&acmNo1=2...".
-        Dim strParams As String = "&acmYear=" & intDefYear & "&acmWordNum=" & strDefAcmWordNum _
+        Return "&acmYear=" & intDefYear & "&acmWordNum=" & strDefAcmWordNum _
         & "&acmNo=" & intDefAcmNo & "&acmNo1=" & intDefAcmNo1 _
         & "&acpPayYear=" & intDefAcpPayYear & "&acpPayNo=" & intDefAcpPayNo & "&acpPayNo1=" & intDefAcpPayNo1
-        Return strParams
     End Function
 
     Private Sub GetActDataStatus()
